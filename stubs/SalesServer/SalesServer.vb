@@ -8,6 +8,7 @@ Public Module SalesServer
 	Private ReadOnly m_nsSoap As XNamespace = "http://schemas.xmlsoap.org/soap/envelope/"
 	Private ReadOnly m_nsService As XNamespace = "http://salesserver.example/webservices/wsvistasalessrvr"
 	Private ReadOnly m_nsMessage As XNamespace = "http://salesserver.example/webservices/wsvistasalessrvr/VSSMessage.xsd"
+	Private ReadOnly m_strVersion As String = GetType(SalesServer).Assembly.GetName().Version.ToString()
 
 	''' <summary>
 	''' Takes the port as its one argument, 8080 when none is given, and runs until stopped.
@@ -20,26 +21,22 @@ Public Module SalesServer
 	End Sub
 
 	''' <summary>
-	''' Listens on loopback at Port and answers each request in turn on a background thread, until
-	''' the listener that it returns is stopped.
+	''' Listens on loopback at Port and answers each request in turn on a background thread, for as
+	''' long as the process runs.
 	''' </summary>
-	Public Function Start(Port As Integer) As HttpListener
+	Public Sub Start(Port As Integer)
 		Dim listener As New HttpListener
 		listener.Prefixes.Add("http://localhost:" & Port & "/")
 		listener.Start()
 		Dim listenThread As New Thread(
 			Sub()
-				Try
-					While True
-						Answer(listener.GetContext())
-					End While
-				Catch ex As Exception When Not listener.IsListening
-				End Try
+				While True
+					Answer(listener.GetContext())
+				End While
 			End Sub)
 		listenThread.IsBackground = True
 		listenThread.Start()
-		Return listener
-	End Function
+	End Sub
 
 	''' <summary>
 	''' Answers with the action's reply, or with HTTP 500 and a SOAP Fault when the action is unknown
@@ -69,12 +66,11 @@ Public Module SalesServer
 
 	Private Function Respond(Action As String, Request As XElement) As XElement
 		Dim ns As XNamespace = m_nsService
-		Dim strVersion As String = GetType(SalesServer).Assembly.GetName().Version.ToString()
 		Select Case Action
 			Case "GetVersion"
-				Return New XElement(ns + "GetVersionResponse", New XElement(ns + "GetVersionResult", strVersion))
+				Return New XElement(ns + "GetVersionResponse", New XElement(ns + "GetVersionResult", m_strVersion))
 			Case "GetVersionEx"
-				Return New XElement(ns + "GetVersionExResponse", New XElement(ns + "GetVersionExResult", CStr(Request.Element(ns + "ServerName")) & " " & strVersion))
+				Return New XElement(ns + "GetVersionExResponse", New XElement(ns + "GetVersionExResult", CStr(Request.Element(ns + "ServerName")) & " " & m_strVersion))
 			Case "Execute", "ExecuteEx"
 				Dim response As VSSResponse = Run(Request.Elements())
 				Return New XElement(ns + (Action & "Response"), New XElement(ns + (Action & "Result"), response.Result), New XElement(ns + "ReturnData", response.ReturnData))
