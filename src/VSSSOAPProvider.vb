@@ -10,7 +10,7 @@ Public Class VSSSOAPProvider
 
 	Private m_SalesSrvr As WSVistaSalesSrvr.WSVistaSalesSrvr
 	Private m_strServerUrl As String
-	Private m_lngTimeoutInMillis As Long
+	Private m_intTimeoutInMillis As Integer
 
 	''' <summary>
 	''' Leaves the proxy unset, so InitSettings must be called before any Execute call.
@@ -28,11 +28,10 @@ Public Class VSSSOAPProvider
 	''' </summary>
 	Public Sub InitSettings(URL As String, Timeout As Integer, Optional EnableDecompression As Boolean = False)
 		m_strServerUrl = URL
-		m_lngTimeoutInMillis = Timeout
+		m_intTimeoutInMillis = Timeout
 		m_SalesSrvr = New WSVistaSalesSrvr.WSVistaSalesSrvr
 		m_SalesSrvr.Url = m_strServerUrl
-		' CInt cannot overflow here because the value came in as an Integer.
-		m_SalesSrvr.Timeout = CInt(m_lngTimeoutInMillis)
+		m_SalesSrvr.Timeout = m_intTimeoutInMillis
 		m_SalesSrvr.EnableDecompression = EnableDecompression
 	End Sub
 
